@@ -1,0 +1,64 @@
+Partial Class frmEditOneSchedule
+    Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+    Friend WithEvents Frame5 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdCreateTemplate As C1.Win.C1Input.C1Button
+    Friend WithEvents lblEditing As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents DTPicker3 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label3 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents DTPicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Frame3 As System.Windows.Forms.GroupBox
+    Friend WithEvents optApptNoEndDate As System.Windows.Forms.RadioButton
+    Friend WithEvents DTPicker2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Frame4 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkDisplayBeforeSending As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSendFolder As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSendFiles As System.Windows.Forms.CheckBox
+    Friend WithEvents txtApptOccurrences As C1.Win.C1Input.C1TextBox
+    Friend WithEvents optApptEndAfter As System.Windows.Forms.RadioButton
+    Friend WithEvents optApptEndDate As System.Windows.Forms.RadioButton
+    Friend WithEvents Label2 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtSendFiles As C1.Win.C1Input.C1TextBox
+    Friend WithEvents txtSendFolder As C1.Win.C1Input.C1TextBox
+    Friend WithEvents cmdOk As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdCancel As C1.Win.C1Input.C1Button
+    Friend WithEvents chkWeekThursdayOLD As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWeekWednesdayOLD As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWeekTuesdayOLD As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWeekMondayOLD As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWeekFridayOLD As System.Windows.Forms.CheckBox
+    Friend WithEvents TabInterval As C1.Win.C1Command.C1DockingTab
+    Friend WithEvents TabPageDaily As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents lblDailyDay As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtDailyOccurrence As C1.Win.C1Input.C1TextBox
+    Friend WithEvents optDailyDay As System.Windows.Forms.RadioButton
+    Friend WithEvents Frame2 As System.Windows.Forms.GroupBox
+    Friend WithEvents TabPageMonthly As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents TabPageYearly As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents chkRepeatDaily As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRepeatMonthly As System.Windows.Forms.CheckBox
+    Friend WithEvents optMonthWeekday As System.Windows.Forms.RadioButton
+    Friend WithEvents optMonthDay As System.Windows.Forms.RadioButton
+    Friend WithEvents Label11 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtMonthOccurrence As C1.Win.C1Input.C1TextBox
+    Friend WithEvents lblMonthlyRegen As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents Label10 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents lblMonthlyRegen2 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents chkRepeatYearly As System.Windows.Forms.CheckBox
+    Friend WithEvents optYearDay As System.Windows.Forms.RadioButton
+    Friend WithEvents optYearDate As System.Windows.Forms.RadioButton
+    Friend WithEvents Label12 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents Label13 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents cmdChooseFolder As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdChooseFiles As C1.Win.C1Input.C1Button
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents cboMonthWeekdayOccurrence As System.Windows.Forms.ComboBox
+    Friend WithEvents cboMonthDay As System.Windows.Forms.ComboBox
+    Friend WithEvents cboMonthWeekday As System.Windows.Forms.ComboBox
+    Friend WithEvents cboYearDayMonth As System.Windows.Forms.ComboBox
+    Friend WithEvents cboYearWeekday As System.Windows.Forms.ComboBox
+#End Region
+End Class
