@@ -648,9 +648,8 @@ ErrHandler:
                             iProgress = 90
                             tempInterval = recurrencePattern.Interval
 
-                            ' Instance is shifted down by one before the cast here, while the
-                            ' yearly branch casts it unshifted. Each cast has to match the
-                            ' numbering of its own enum.
+                            ' Instance (1 to 5) is shifted down by one before the cast here, as in
+                            ' the yearly branch: both enums number First to Last from 0.
                             monthlySpecificFirstPart = CType((recurrencePattern.Instance - 1),  _
                                     MonthlySpecificDatePartOne)
 
@@ -736,7 +735,7 @@ ErrHandler:
                         iProgress = 115
                         tempInterval = recurrencePattern.Interval
 
-                        yearlySpecificFirstPart = CType(recurrencePattern.Instance,  _
+                        yearlySpecificFirstPart = CType((recurrencePattern.Instance - 1),  _
                                 YearlySpecificDatePartOne)
 
                         ' As in the monthly branch, a mask that matches none of these leaves

@@ -255,8 +255,8 @@ L0:
             End If
         End If
 
-        ' Everything below runs only for a Yes reply, so replaceWanted is True inside this block.
-        If myReply = MsgBoxResult.Yes Then
+        ' Everything below runs for a Yes (replace) or No (append) reply.
+        If myReply = MsgBoxResult.Yes Or myReply = MsgBoxResult.No Then
 
             myResult = False
             myOlApp = m_host.OutlookApplication
@@ -1017,7 +1017,7 @@ L0:
         If replaceWanted Then
             ' Removing from the end keeps the indices not yet visited valid.
             For myIndex2 = mySEList.Count - 1 To 0 Step -1
-                mySEList.Remove(myIndex2)
+                mySEList.Remove(mySEList.Item(myIndex2).ID)
             Next
         End If
 
@@ -1176,7 +1176,7 @@ L0:
 
             If replaceWanted Then
                 For myIndex2 = mySEList.Count - 1 To 0 Step -1
-                    mySEList.Remove(myIndex2)
+                    mySEList.Remove(mySEList.Item(myIndex2).ID)
                 Next
             End If
 
@@ -1307,6 +1307,7 @@ L0:
                 ' Copy the existing template file to our app settings folder
                 myTargetFolderPath = Path.GetDirectoryName(YSUtil_GetAppDataFolder())
                 mySourceFileName = Path.GetDirectoryName(mySourceFullPathName)
+                myTargetFullPathName = mySourceFullPathName
                 If (mySourceFileName = myTargetFolderPath) Then
                     ' Nothing to do -- it's already been copied 
                     WriteToLog("GetEmailTemplatePath", "Already found: " + mySourceFullPathName)
@@ -1324,7 +1325,7 @@ L0:
                     ' overwritten.
                     My.Computer.FileSystem.CopyFile(mySourceFullPathName, myTargetFullPathName, True)
                 End If
-                Return myTargetFolderPath & Path.DirectorySeparatorChar & Path.GetFileName(mySourceFullPathName)
+                Return myTargetFullPathName
 
             Else
                 lastLineNumber = 6
@@ -1352,7 +1353,7 @@ L0:
 
                 My.Computer.FileSystem.CopyFile(mySourceFileName, myTargetFullPathName, True)
 
-                Return myTargetFolderPath & Path.DirectorySeparatorChar & Path.GetFileName(mySourceFullPathName)
+                Return myTargetFullPathName
 
             Else
                 ' Let the calling routine handle this case

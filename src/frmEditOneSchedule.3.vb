@@ -574,7 +574,7 @@ ErrHandler:
 	''' Drops the references to the edited schedule and the Outlook application when the form
 	''' closes.
 	''' </summary>
-	Private Sub frmEditOneSchedule_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs)
+	Private Sub frmEditOneSchedule_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
 		m_scheduledEmail = Nothing
 		m_olApp = Nothing

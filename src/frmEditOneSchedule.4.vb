@@ -10,7 +10,7 @@ Imports RecurrenceGenerator
 Partial Friend Class frmEditOneSchedule
 	Inherits System.Windows.Forms.Form
 
-	Private Sub frmEditOneSchedule_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub frmEditOneSchedule_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		' Any error skips the remaining loading, including centering the form.
 		On Error GoTo L0
 		

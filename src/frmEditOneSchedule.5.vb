@@ -68,11 +68,11 @@ Partial Friend Class frmEditOneSchedule
                 ' Recurrence will recur on specific days.
                 repeatOccurrence = CInt(Me.txtDailyOccurrence.Text)
                 ' A day interval is passed here; the other branch always uses an interval of 1
-                ' with the AfterXDays regeneration type.
+                ' with the EveryWeekday regeneration type.
                 sValues = thisDailyRecurrence.GetValues(repeatOccurrence)
             Else
-                ' Recurrence will recur after a day count.
-                sValues = thisDailyRecurrence.GetValues(1, RecurrenceGenerator.DailyRegenType.AfterXDays)
+                ' Recurrence will recur on every weekday.
+                sValues = thisDailyRecurrence.GetValues(1, RecurrenceGenerator.DailyRegenType.EveryWeekday)
             End If
         ElseIf Me.chkRepeatWeekly.Checked Then
             ' User selected "Weekly-Type" recurrence.
@@ -167,7 +167,8 @@ Partial Friend Class frmEditOneSchedule
                 daySelection = CType(Me.cboYearWeekday.SelectedIndex, RecurrenceGenerator.YearlySpecificDatePartTwo)
                 Dim dayMonth As RecurrenceGenerator.YearlySpecificDatePartThree
                 dayMonth = CType(Me.cboYearDayMonth.SelectedIndex + 1, RecurrenceGenerator.YearlySpecificDatePartThree)
-                monthlyAdjustment = CInt(Me.txtMonthlyAdjustment.Text)
+                monthlyAdjustment = CInt(Me.txtYearlyAdjustment.Text)
+                thisYearlyRecurrence.AdjustmentValue = monthlyAdjustment
                 sValues = thisYearlyRecurrence.GetValues(dayOccurrence, daySelection, dayMonth)
             End If
         ElseIf Me.chkRepeatHourly.Checked Then

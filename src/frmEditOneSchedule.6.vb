@@ -116,7 +116,7 @@ Partial Friend Class frmEditOneSchedule
     ''' Escape closes the dialog the same way as clicking Cancel. The form sees keys typed into its
     ''' child controls only when KeyPreview is True.
     ''' </summary>
-    Private Sub frmEditOneSchedule_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub frmEditOneSchedule_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         ' 27 is the ASCII code for Escape.
         If KeyAscii = 27 Then

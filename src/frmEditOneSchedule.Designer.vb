@@ -1167,6 +1167,7 @@ Partial Class frmEditOneSchedule
         Me.Controls.Add(Me.Frame1)
         Me.Controls.Add(Me.Frame5)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
         Me.Name = "frmEditOneSchedule"
         Me.Text = "Configure a Recurring Email"
         Me.Frame5.ResumeLayout(False)

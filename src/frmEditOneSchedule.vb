@@ -46,10 +46,9 @@ Partial Friend Class frmEditOneSchedule
 
 #Region " Private variables "
     ''' <summary>
-    ''' Because this event is Private, only code inside this class can raise it or attach a handler
-    ''' to it. Another form cannot subscribe.
+    ''' Raised after OK has saved the schedule; UC1 handles it to refill its list.
     ''' </summary>
-    Private Event RefreshGrid As RefreshGridEventHandler
+    Public Event RefreshGrid As RefreshGridEventHandler
 
     ''' <summary>
     ''' Any code that reads or stores this setting must use this exact spelling, so the key is kept
