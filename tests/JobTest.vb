@@ -28,6 +28,7 @@ Public MustInherit Class JobTest
         For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
             window.Dispose()
         Next
+        IO.Directory.Delete(Root, True)
     End Sub
 
     ''' <summary>

@@ -15,8 +15,8 @@ Public Class Application
         End Get
     End Property
 
+    ''' <summary>An empty mail item (olMailItem).</summary>
     Public Function CreateItem(itemType As OlItemType) As Object
-        If itemType = OlItemType.olAppointmentItem Then Return New AppointmentItem()
         Return New MailItem()
     End Function
 
@@ -37,7 +37,7 @@ Public Class [NameSpace]
         If String.IsNullOrEmpty(entryID) Then Return Nothing
         Dim folderPath As String = Path.Combine(ItemFile.StoreFolder(), entryID)
         If Not Directory.Exists(folderPath) Then Return Nothing
-        Return New MAPIFolder(entryID, folderPath)
+        Return New MAPIFolder(folderPath)
     End Function
 
     ''' <summary>The accounts listed in the store's Accounts.txt, one address a line.</summary>
@@ -61,12 +61,6 @@ Public Class Accounts
         Next
     End Sub
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return m_accounts.Count
-        End Get
-    End Property
-
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return m_accounts.GetEnumerator()
     End Function
@@ -85,13 +79,9 @@ End Class
 
 Public Class MAPIFolder
 
-    Friend Sub New(id As String, folder As String)
-        EntryID = id
+    Friend Sub New(folder As String)
         FolderPath = folder
     End Sub
-
-    ''' <summary>The folder's name inside the store.</summary>
-    Public ReadOnly Property EntryID As String
 
     ''' <summary>The folder's path on disk.</summary>
     Public ReadOnly Property FolderPath As String

@@ -1,5 +1,5 @@
 ' Stand-in for Outlook (Microsoft.Office.Interop.Outlook), a host program that can't be had here:
-' AppointmentItem and its RecurrencePattern, read from and saved as item files (ItemFile.vb).
+' AppointmentItem and its RecurrencePattern, read from item files (ItemFile.vb).
 
 Public Class AppointmentItem
 
@@ -29,10 +29,6 @@ Public Class AppointmentItem
         If Pattern Is Nothing Then Return New RecurrencePattern(Start)
         Return Pattern
     End Function
-
-    Public Sub SaveAs(filePath As String, Optional type As Object = Nothing)
-        ItemFile.Write(Me, filePath)
-    End Sub
 
 End Class
 

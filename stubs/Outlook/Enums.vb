@@ -3,27 +3,15 @@
 
 Public Enum OlItemType
     olMailItem = 0
-    olAppointmentItem = 1
 End Enum
 
 Public Enum OlSaveAsType
-    olTXT = 0
-    olRTF = 1
-    olTemplate = 2
-    olMSG = 3
-    olDoc = 4
-    olHTML = 5
-    olVCard = 6
-    olVCal = 7
-    olICal = 8
     olMSGUnicode = 9
 End Enum
 
 Public Enum OlRecurrenceState
     olApptNotRecurring = 0
     olApptMaster = 1
-    olApptOccurrence = 2
-    olApptException = 3
 End Enum
 
 Public Enum OlRecurrenceType

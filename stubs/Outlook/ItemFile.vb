@@ -1,5 +1,6 @@
 ' Stand-in for Outlook (Microsoft.Office.Interop.Outlook), a host program that can't be had here:
-' the stand-in's store and its item files, which it reads and writes.
+' the stand-in's store and its item files: it reads mail items and appointments, and writes mail
+' items.
 '
 ' The store is a folder: the one named by the environment variable OUTLOOK_STORE, or, when that is
 ' unset, "OutlookStandIn" under the ApplicationData folder. It is created when first needed.
@@ -19,7 +20,7 @@
 '   Attachment: /path/to/file          one line for each attachment
 ' An appointment:
 '   Subject: ...
-'   Start: 2024-01-01T08:30:00         dates are invariant, written round-trippable ("o")
+'   Start: 2024-01-01T08:30:00         dates are invariant ("2024-01-01", "2024-01-01T08:30:00")
 '   End: 2024-01-01T09:00:00           (missing: Start; missing Start: today)
 '   RecurrenceType: olRecursWeekly     only when it recurs: with this line it has a pattern, and the
 '                                      lines below belong to it. Enum values by name or number.
@@ -116,47 +117,22 @@ Friend Module ItemFile
         Return mail
     End Function
 
-    ''' <summary>Writes a MailItem or an AppointmentItem as an item file. A mail item's Account
-    ''' line is sentFrom when that is given.</summary>
-    Friend Sub Write(item As Object, filePath As String, Optional sentFrom As String = Nothing)
+    ''' <summary>Writes a mail item as an item file; its Account line is sentFrom when that is
+    ''' given.</summary>
+    Friend Sub Write(mail As MailItem, filePath As String, Optional sentFrom As String = Nothing)
         Dim sb As New StringBuilder()
-        If TypeOf item Is AppointmentItem Then
-            Dim appt As AppointmentItem = CType(item, AppointmentItem)
-            sb.AppendLine("Type: Appointment")
-            sb.AppendLine("Subject: " & appt.Subject)
-            sb.AppendLine("Start: " & DateText(appt.Start))
-            sb.AppendLine("End: " & DateText(appt.End))
-            If appt.IsRecurring Then
-                Dim p As RecurrencePattern = appt.GetRecurrencePattern()
-                sb.AppendLine("RecurrenceType: " & p.RecurrenceType.ToString())
-                sb.AppendLine("PatternStartDate: " & DateText(p.PatternStartDate))
-                sb.AppendLine("PatternEndDate: " & DateText(p.PatternEndDate))
-                sb.AppendLine("StartTime: " & DateText(p.StartTime))
-                sb.AppendLine("NoEndDate: " & p.NoEndDate.ToString())
-                sb.AppendLine("Occurrences: " & p.Occurrences.ToString(CultureInfo.InvariantCulture))
-                sb.AppendLine("Interval: " & p.Interval.ToString(CultureInfo.InvariantCulture))
-                sb.AppendLine("DayOfWeekMask: " & p.DayOfWeekMask.ToString())
-                sb.AppendLine("DayOfMonth: " & p.DayOfMonth.ToString(CultureInfo.InvariantCulture))
-                sb.AppendLine("Instance: " & p.Instance.ToString(CultureInfo.InvariantCulture))
-                sb.AppendLine("MonthOfYear: " & p.MonthOfYear.ToString(CultureInfo.InvariantCulture))
-            End If
-            sb.AppendLine("Body:")
-            sb.Append(appt.Body)
-        Else
-            Dim mail As MailItem = CType(item, MailItem)
-            If sentFrom Is Nothing Then
-                sentFrom = If(mail.SendUsingAccount Is Nothing, "", mail.SendUsingAccount.SmtpAddress)
-            End If
-            sb.AppendLine("Type: Mail")
-            sb.AppendLine("To: " & mail.To)
-            sb.AppendLine("Subject: " & mail.Subject)
-            sb.AppendLine("Account: " & sentFrom)
-            For Each attachment As String In mail.Attachments.Paths
-                sb.AppendLine("Attachment: " & attachment)
-            Next
-            sb.AppendLine("Body:")
-            sb.Append(mail.Body)
+        If sentFrom Is Nothing Then
+            sentFrom = If(mail.SendUsingAccount Is Nothing, "", mail.SendUsingAccount.SmtpAddress)
         End If
+        sb.AppendLine("Type: Mail")
+        sb.AppendLine("To: " & mail.To)
+        sb.AppendLine("Subject: " & mail.Subject)
+        sb.AppendLine("Account: " & sentFrom)
+        For Each attachment As String In mail.Attachments.Paths
+            sb.AppendLine("Attachment: " & attachment)
+        Next
+        sb.AppendLine("Body:")
+        sb.Append(mail.Body)
         File.WriteAllText(filePath, sb.ToString(), New UTF8Encoding(False))
     End Sub
 
@@ -174,10 +150,6 @@ Friend Module ItemFile
     Private Function IntField(fields As Dictionary(Of String, String), key As String, fallback As Integer) As Integer
         If Not fields.ContainsKey(key) Then Return fallback
         Return Integer.Parse(fields(key), CultureInfo.InvariantCulture)
-    End Function
-
-    Private Function DateText(value As Date) As String
-        Return value.ToString("o", CultureInfo.InvariantCulture)
     End Function
 
 End Module

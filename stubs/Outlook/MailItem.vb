@@ -89,10 +89,6 @@ Public Class Recipients
         End Get
     End Property
 
-    Public Sub Add(address As String)
-        m_mail.To = If(m_mail.To.Trim() = "", address, m_mail.To & "; " & address)
-    End Sub
-
     ''' <summary>True when every recipient is an e-mail address (also when there are none).</summary>
     Public Function ResolveAll() As Boolean
         For Each address As String In Addresses()
@@ -114,11 +110,5 @@ Public Class Attachments
     Public Sub Add(source As String)
         Paths.Add(source)
     End Sub
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return Paths.Count
-        End Get
-    End Property
 
 End Class
