@@ -6,8 +6,9 @@ Public Class HostTests
 
     <Fact>
     Public Sub PanelShowsTheStoredEmailsWithTheirNextOccurrenceAndHelp()
-        Dim start As Date = Today.AddDays(-1).AddHours(10)
-        Dim nextDate As Date = If(Today.AddHours(10) > Now.AddMinutes(-5), Today.AddHours(10), Today.AddDays(1).AddHours(10))
+        Dim hour As Integer = (Now.Hour + 12) Mod 24
+        Dim start As Date = Today.AddDays(-1).AddHours(hour)
+        Dim nextDate As Date = If(Today.AddHours(hour) > Now, Today.AddHours(hour), Today.AddDays(1).AddHours(hour))
 
         StoreEmails(New CScheduledEmail With {.Name = "Daily report", .SeriesInfo = New DailyRecurrenceSettings(start).GetValues(1).GetSeriesInfo()},
                     New CScheduledEmail With {.Name = "Old notice", .SeriesInfo = New DailyRecurrenceSettings(#1/1/2020 9:00 AM#, 1).GetValues(1).GetSeriesInfo()})

@@ -10,14 +10,13 @@ Public MustInherit Class JobTest
     Protected ReadOnly DataFolder As String
     Protected ReadOnly Store As String
     Protected ReadOnly Strings As Dictionary(Of String, String)
+    ' The settings of whoever runs the tests, put back when a test ends.
+    Private ReadOnly m_userSettings As String(,) = GetAllSettings(Title, "RecurringEmail")
 
     Protected Sub New()
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(Root, "config"))
         Environment.SetEnvironmentVariable("OUTLOOK_STORE", IO.Path.Combine(Root, "store"))
-        Try
-            DeleteSetting(Title)
-        Catch ex As ArgumentException
-        End Try
+        ClearSettings()
         SaveSetting(Title, "RecurringEmail", "AutomaticBackupWanted", "False")
         DataFolder = ElnetoShared.YSUtil_GetAppDataFolder()
         Store = IO.Directory.CreateDirectory(IO.Path.Combine(Root, "store")).FullName
@@ -29,6 +28,17 @@ Public MustInherit Class JobTest
             window.Dispose()
         Next
         IO.Directory.Delete(Root, True)
+        ClearSettings()
+        For row As Integer = 0 To If(m_userSettings Is Nothing, -1, m_userSettings.GetUpperBound(0))
+            SaveSetting(Title, "RecurringEmail", m_userSettings(row, 0), m_userSettings(row, 1))
+        Next
+    End Sub
+
+    Private Shared Sub ClearSettings()
+        Try
+            DeleteSetting(Title)
+        Catch ex As ArgumentException
+        End Try
     End Sub
 
     ''' <summary>
