@@ -1,6 +1,5 @@
 ' Converting the schedules of an older version: the phrases of an appointment's body, the mapping of
 ' Outlook's patterns, and Convert... from a calendar or from a zip of appointment files.
-Imports RecurrenceGenerator
 
 Public Class ConversionTests
     Inherits JobTest

@@ -1,6 +1,5 @@
 ' Adding and editing a scheduled email through the editor that the panel opens, and the editor's
 ' checks.
-Imports RecurrenceGenerator
 
 Public Class EditorTests
     Inherits JobTest

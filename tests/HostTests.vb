@@ -1,5 +1,4 @@
 ' The panel in its host: the list as stored, the hot help, and the settings kept by Apply.
-Imports RecurrenceGenerator
 
 Public Class HostTests
     Inherits JobTest

@@ -1,6 +1,5 @@
 ' The recurrence rules, through the editor's own code: the series that GetSeriesInfo makes of its
 ' tabs, the dates of that series, and the tabs that Load shows for it again.
-Imports RecurrenceGenerator
 
 Public Class RecurrenceTests
     Inherits JobTest
