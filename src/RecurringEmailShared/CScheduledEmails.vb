@@ -19,10 +19,12 @@ Namespace Global.RecurringEmail.RecurringEmailShared
         ''' Reads the list; with no file yet the list is empty.
         ''' </summary>
         Public Function Load() As Boolean
+            Dim path As String = FilePath()
+
             Try
                 m_emails = New List(Of CScheduledEmail)
-                If IO.File.Exists(FilePath()) Then
-                    Using reader As IO.Stream = IO.File.OpenRead(FilePath())
+                If IO.File.Exists(path) Then
+                    Using reader As IO.Stream = IO.File.OpenRead(path)
                         m_emails = m_serializer.Deserialize(reader)
                     End Using
                 End If
