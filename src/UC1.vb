@@ -748,8 +748,8 @@ L0:
 
     ''' <summary>
     ''' Builds a fresh zip while keeping the previous backup until the new one is closed. The old
-    ''' file is then sent to the Recycle Bin. If Load fails, an empty zip is still created and the
-    ''' function returns True.
+    ''' file is then sent to the Recycle Bin. If Load fails, the previous backup is kept and the
+    ''' function returns False.
     ''' </summary>
     Private Function BackupToZipFile(ByVal myZipFileName As String) As Boolean
         Dim myZipFile As C1ZipFile
@@ -805,6 +805,8 @@ L0:
             lastLineNumber = 10
             myZipFile.Entries.Add(myTargetFile)
 
+        Else
+            Err.Raise(vbObjectError, , "Could not load scheduled emails")
         End If
 
         lastLineNumber = 12
@@ -837,7 +839,7 @@ L0:
         End If
 
         If My.Computer.FileSystem.FileExists(myZipFileName & ".ToBeDeleted") Then
-            My.Computer.FileSystem.RenameFile(myZipFileName & ".ToBeDeleted", myZipFileName)
+            My.Computer.FileSystem.RenameFile(myZipFileName & ".ToBeDeleted", Path.GetFileName(myZipFileName))
         End If
 
 
@@ -978,6 +980,9 @@ L0:
 
 L0:
         YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.Restore")
+        If myZipFile IsNot Nothing Then
+            myZipFile.Close()
+        End If
 
     End Sub
 
@@ -1007,6 +1012,7 @@ L0:
         mySEList = New RecurringEmailShared.CScheduledEmails
         myResult = mySEList.Load
         If Not myResult Then
+            ConvertFromAppointments = False
             mySEList = Nothing
             Exit Function
         End If
@@ -1254,9 +1260,9 @@ L0:
             Next
         End If
 
-        ' Save runs whether or not Load succeeded.
+        ' Save runs only if Load succeeded, so a list that could not be read is not overwritten.
         lastLineNumber = 40
-        myResult = mySEList.Save
+        If myResult Then myResult = mySEList.Save
         If myResult Then
             myString = YSUtil_GetHelpForControl(m_langStrings, 111) & mySEList.Count & YSUtil_GetHelpForControl(m_langStrings, 112)
         Else
@@ -1270,6 +1276,9 @@ L0:
 
 L0:
         YSUtil_MsgBox("Error occurred at line " & lastLineNumber & ". Reason: " & Err.Description, , "RecurringEmail.ConvertFromZipFile")
+        If myZipFile IsNot Nothing Then
+            myZipFile.Close()
+        End If
         Return ConvertFromZipFile
     End Function
 

@@ -207,7 +207,7 @@ ErrHandler:
 			' An .oft is converted once into a .msg of the same name, and m_templateFilePath is
 			' switched to it. Later edits then open and overwrite the .msg, and the .oft is left
 			' unchanged.
-			If sFilename.EndsWith(".oft") Then
+			If sFilename.EndsWith(".oft", StringComparison.OrdinalIgnoreCase) Then
 				intLastLineNumber = 20
 				If My.Computer.FileSystem.FileExists(sFilename) = False Then
 					'Template file does not exist!
@@ -217,7 +217,7 @@ ErrHandler:
 
 				olItem = m_olApp.CreateItemFromTemplate(sFilename)
 
-				sFilename = sFilename.Replace(".oft", ".msg")
+				sFilename = Path.ChangeExtension(sFilename, ".msg")
 				m_templateFilePath = sFilename
 
 				intLastLineNumber = 21
@@ -359,11 +359,11 @@ ErrHandler:
 
 		' An .oft is converted to a .msg in the same folder. A .msg is used directly as the
 		' template.
-		If sFilename.EndsWith(".oft") Then
+		If sFilename.EndsWith(".oft", StringComparison.OrdinalIgnoreCase) Then
 			intLastLineNumber = 20
 			olItem = m_olApp.CreateItemFromTemplate(sFilename)
 
-			sFilename = sFilename.Replace(".oft", ".msg")
+			sFilename = Path.ChangeExtension(sFilename, ".msg")
 			m_templateFilePath = sFilename
 
 			intLastLineNumber = 21
@@ -535,11 +535,11 @@ ErrHandler:
 							intLastLineNumber = 16
 							RaiseEvent RefreshGrid()
 						Else
-							YSUtil_MsgBox("Error occurred.  Reason: Could not save scheduled emails", MsgBoxResult.Ok, "RecurringEmail.frmEditOnSchedule.Ok")
+							YSUtil_MsgBox("Error occurred.  Reason: Could not save scheduled emails", MsgBoxStyle.OkOnly, "RecurringEmail.frmEditOnSchedule.Ok")
 						End If
 					End If
 				Else
-					YSUtil_MsgBox("Error occurred.  Reason: Could not load scheduled emails", MsgBoxResult.Ok, "RecurringEmail.frmEditOnSchedule.Ok")
+					YSUtil_MsgBox("Error occurred.  Reason: Could not load scheduled emails", MsgBoxStyle.OkOnly, "RecurringEmail.frmEditOnSchedule.Ok")
 				End If
 
 				intLastLineNumber = 18
@@ -558,7 +558,7 @@ ErrHandler:
 		sMsg = "Error occurred at line " & intLastLineNumber & ".  Reason: " & Err.Description
 		YSUtil_MsgBox(
 			sMsg,
-			MsgBoxResult.Ok,
+			MsgBoxStyle.OkOnly,
 			"RecurringEmail.frmEditOnSchedule.Ok")
 		Exit Sub
 

@@ -163,9 +163,10 @@ Partial Friend Class frmEditOneSchedule
                         If randomRecurrenceValues Is Nothing Then
                             RecurringEmail.RecurringEmailShared.GlobalShared.WriteToLog("frmEditOneSchedule.Load", "Warning: randomRecurrenceValues is Nothing!")
                         End If
-                        Dim randomDateValues As List(Of DateTime) = randomRecurrenceValues.Values
-                        If randomRecurrenceValues Is Nothing Then
+                        Dim randomDateValues As List(Of DateTime) = randomRecurrenceValues?.Values
+                        If randomDateValues Is Nothing Then
                             RecurringEmail.RecurringEmailShared.GlobalShared.WriteToLog("frmEditOneSchedule.Load", "Warning: randomDateValues is Nothing!")
+                            randomDateValues = New List(Of DateTime)
                         End If
                         RecurringEmail.RecurringEmailShared.GlobalShared.WriteToLog("frmEditOneSchedule.Load", "Values.Count: " & randomDateValues.Count)
                         ' Each random date goes on its own line as short date, a space and short

@@ -44,6 +44,15 @@ Public Class BackupTests
 
         Assert.Equal({BackupZip()}, IO.Directory.GetFiles(DataFolder, "*.zip*"))
         Assert.Equal({"Report.msg", "ScheduledEmails.xml"}, EntriesOf(BackupZip()))
+
+        ' A list that can't be read makes no backup, and the last one is put back.
+        IO.File.WriteAllText(DataFolder & "ScheduledEmails.xml", "not a list")
+        Using modals As New Modals(DialogResult.Yes, DialogResult.OK, DialogResult.OK)
+            panel.btnBackup.PerformClick()
+            Assert.Equal(Strings("104") & BackupZip(), modals.Texts.Last())
+        End Using
+        Assert.Equal({BackupZip()}, IO.Directory.GetFiles(DataFolder, "*.zip*"))
+        Assert.Equal({"Report.msg", "ScheduledEmails.xml"}, EntriesOf(BackupZip()))
     End Sub
 
     <Fact>

@@ -138,6 +138,14 @@ Public Class ConversionTests
         Assert.Contains("Subject: Weekly", IO.File.ReadAllLines(DataFolder & "Template-1.msg"))
         Assert.Contains("Subject: Existing", IO.File.ReadAllLines(DataFolder & "Weekly.msg"))
         Assert.Equal({#3/6/2028 7:00:00 AM#, #3/13/2028 7:00:00 AM#}, RecurrenceHelper.GetRecurrenceValues(converted(2).SeriesInfo).Values)
+
+        ' A list that can't be read is not overwritten.
+        IO.File.WriteAllText(DataFolder & "ScheduledEmails.xml", "not a list")
+        Using modals As New Modals(DialogResult.No, zipPath, DialogResult.OK)
+            panel.cmdConvert.PerformClick()
+            Assert.Equal({Strings("168"), Strings("97"), Strings("115")}, modals.Texts)
+        End Using
+        Assert.Equal("not a list", IO.File.ReadAllText(DataFolder & "ScheduledEmails.xml"))
     End Sub
 
 End Class
