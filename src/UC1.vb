@@ -972,6 +972,7 @@ L0:
 
         End If
 
+        FillGrid()
         MsgBox(YSUtil_GetHelpForControl(m_langStrings, 108) & myZipFileName, , "Schedule Recurring Email")
 
         myDialog = Nothing

@@ -67,6 +67,7 @@ Partial Friend Class frmEditOneSchedule
                 ' guard makes those handlers return at once, so they do not clear boxes or toggle
                 ' controls in turn.
                 m_initializing = True
+                chkRepeatWeekly.Checked = False
                 chkRepeatMonthly.Checked = False
                 chkRepeatYearly.Checked = False
 
@@ -79,11 +80,26 @@ Partial Friend Class frmEditOneSchedule
         End If
     End Sub
 
+    Private Sub chkRepeatWeekly_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkRepeatWeekly.CheckStateChanged
+        If Not m_initializing Then
+            If chkRepeatWeekly.Checked Then
+                m_initializing = True
+                chkRepeatDaily.Checked = False
+                chkRepeatMonthly.Checked = False
+                chkRepeatYearly.Checked = False
+                chkRepeatHourly.Checked = False
+                chkRepeatRandom.Checked = False
+                m_initializing = False
+            End If
+        End If
+    End Sub
+
     Private Sub chkRepeatMonthly_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkRepeatMonthly.CheckStateChanged
         If Not m_initializing Then
             If chkRepeatMonthly.Checked Then
                 m_initializing = True
                 chkRepeatDaily.Checked = False
+                chkRepeatWeekly.Checked = False
                 chkRepeatYearly.Checked = False
                 chkRepeatHourly.Checked = False
                 chkRepeatRandom.Checked = False
@@ -97,6 +113,7 @@ Partial Friend Class frmEditOneSchedule
             If chkRepeatYearly.Checked Then
                 m_initializing = True
                 chkRepeatDaily.Checked = False
+                chkRepeatWeekly.Checked = False
                 chkRepeatMonthly.Checked = False
                 chkRepeatHourly.Checked = False
                 chkRepeatRandom.Checked = False
@@ -111,6 +128,7 @@ Partial Friend Class frmEditOneSchedule
             If chkRepeatHourly.Checked Then
                 m_initializing = True
                 chkRepeatDaily.Checked = False
+                chkRepeatWeekly.Checked = False
                 chkRepeatMonthly.Checked = False
                 chkRepeatYearly.Checked = False
                 chkRepeatRandom.Checked = False
@@ -127,6 +145,7 @@ Partial Friend Class frmEditOneSchedule
                 m_initializing = True
 
                 chkRepeatDaily.Checked = False
+                chkRepeatWeekly.Checked = False
                 chkRepeatMonthly.Checked = False
                 chkRepeatYearly.Checked = False
                 chkRepeatHourly.Checked = False

@@ -139,12 +139,11 @@ Partial Friend Class frmEditOneSchedule
                         cboYearDateMonth.SelectedIndex = friendlyValues.SpecificDateMonthValue - 1
                     ElseIf friendlyValues.YearlyRegenType = YearlyRegenType.CustomDate Then
                         optYearDay.Checked = True
-                        ' The yearly custom pattern is selected by text rather than by index, so
-                        ' the ToString output must equal an item's text for the right entry to be
-                        ' chosen.
-                        cboYearDayOccurrence.Text = friendlyValues.YearlySpecificDatePartOne.ToString()
-                        cboYearWeekday.Text = friendlyValues.YearlySpecificDatePartTwo.ToString()
-                        cboYearDayMonth.Text = friendlyValues.YearlySpecificDatePartThree.ToString()
+                        ' As in the monthly case, the enums index the combos' items; the months
+                        ' are 1-based.
+                        cboYearDayOccurrence.SelectedIndex = friendlyValues.YearlySpecificDatePartOne
+                        cboYearWeekday.SelectedIndex = friendlyValues.YearlySpecificDatePartTwo
+                        cboYearDayMonth.SelectedIndex = friendlyValues.YearlySpecificDatePartThree - 1
                         txtYearlyAdjustment.Text = friendlyValues.AdjustmentValue
                     End If
                 ElseIf friendlyValues.RecurrenceType = RecurrenceGenerator.RecurrenceType.Hourly Then
@@ -244,7 +243,7 @@ L0:
         cboMonthWeekday.Items.Add(YSUtil_GetHelpForControl(Me.m_langStrings, 144))
         cboMonthWeekday.Items.Add(YSUtil_GetHelpForControl(Me.m_langStrings, 145))
         For n = 1 To 7
-            cboMonthWeekday.Items.Add(WeekdayName(n))
+            cboMonthWeekday.Items.Add(WeekdayName(n, False, FirstDayOfWeek.Sunday))
             ' The three fixed entries come before the weekdays, so after adding weekday 2 Count is
             ' 5 and the selected index becomes 4.
             If n = currentWeekday Then selectedIndex = cboMonthWeekday.Items.Count
@@ -296,7 +295,7 @@ L0:
         cboYearWeekday.Items.Add(YSUtil_GetHelpForControl(Me.m_langStrings, 144))
         cboYearWeekday.Items.Add(YSUtil_GetHelpForControl(Me.m_langStrings, 145))
         For n = 1 To 7
-            cboYearWeekday.Items.Add(WeekdayName(n))
+            cboYearWeekday.Items.Add(WeekdayName(n, False, FirstDayOfWeek.Sunday))
             ' As in LoadMonthWeekday, the selected index is the position just added, after the
             ' three fixed entries.
             If n = currentWeekday Then selectedIndex = cboYearWeekday.Items.Count

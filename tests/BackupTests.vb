@@ -69,11 +69,13 @@ Public Class BackupTests
         IO.File.Move(BackupZip(), zipPath)
         IO.Directory.Delete(DataFolder, True)
         IO.File.Delete(template)
+        panel = SettingsTab()
 
         Using modals As New Modals(zipPath, DialogResult.OK)
             panel.btnRestore.PerformClick()
             Assert.Equal({Strings("107"), Strings("108") & zipPath}, modals.Texts)
         End Using
+        Assert.Single(GridRows(panel))
         Assert.Equal(DataFolder & "Report.msg", StoredEmails().Single().TemplateFilePath)
         Assert.Contains("Subject: Report", IO.File.ReadAllLines(DataFolder & "Report.msg"))
     End Sub

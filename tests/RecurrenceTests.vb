@@ -86,6 +86,12 @@ Public Class RecurrenceTests
                      {form.chkWeekSunday.Checked, form.chkWeekMonday.Checked, form.chkWeekTuesday.Checked, form.chkWeekWednesday.Checked,
                       form.chkWeekThursday.Checked, form.chkWeekFriday.Checked, form.chkWeekSaturday.Checked})
         Assert.Equal("2", form.txtWeekOccurrence.Text)
+
+        ' One repeat box at a time, weekly too.
+        form.chkRepeatMonthly.CheckState = CheckState.Checked
+        Assert.False(form.chkRepeatWeekly.Checked)
+        form.chkRepeatWeekly.CheckState = CheckState.Checked
+        Assert.False(form.chkRepeatMonthly.Checked)
     End Sub
 
     <Fact>
@@ -145,6 +151,23 @@ Public Class RecurrenceTests
         form = Editor(series)
         Assert.True(form.optYearDay.Checked)
         Assert.Equal({"First", "Monday", "September", "1"}, {form.cboYearDayOccurrence.Text, form.cboYearWeekday.Text, form.cboYearDayMonth.Text, form.txtYearlyAdjustment.Text})
+
+        ' Where the week begins on Monday and the names are German, Montag is still Monday.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            form = Editor()
+            form.chkRepeatYearly.CheckState = CheckState.Checked
+            form.cboYearDayOccurrence.SelectedIndex = 0
+            form.cboYearWeekday.Text = "Montag"
+            form.cboYearDayMonth.SelectedIndex = 8
+            series = SeriesOf(form, #1/1/2028 8:00:00 AM#, 1)
+            Assert.Equal({#9/4/2028 8:00:00 AM#}, DatesOf(series))
+            form = Editor(series)
+            Assert.Equal({"Montag", "September"}, {form.cboYearWeekday.Text, form.cboYearDayMonth.Text})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
@@ -169,6 +192,8 @@ Public Class RecurrenceTests
         Next
         series = SeriesOf(form, #1/1/2028#, Nothing)
         Assert.Equal({#2/1/2028 9:00:00 AM#, #3/9/2028 2:30:00 PM#}, DatesOf(series))
+        ' The greyed start and end don't cut the listed dates.
+        Assert.Equal({#2/1/2028 9:00:00 AM#, #3/9/2028 2:30:00 PM#}, DatesOf(SeriesOf(form, #3/1/2028#, 1)))
         form = Editor(series)
         Assert.True(form.chkRepeatRandom.Checked)
         Assert.Equal(5, form.TabInterval.SelectedIndex)

@@ -27,11 +27,16 @@ Public Class RecurrenceHelper
 
     ''' <summary>
     ''' The dates of a series in order: from the start on, up to the end date (whole day) or the
-    ''' occurrence count. Endless for a series with no end.
+    ''' occurrence count. Endless for a series with no end. Listed (random) dates carry their own
+    ''' times, so the start and the end don't cut them.
     ''' </summary>
     Friend Shared Iterator Function SeriesDates(info As RecurrenceInfo) As IEnumerable(Of Date)
         Dim count As Integer = 0
         For Each d As Date In Candidates(info)
+            If info.RecurrenceType = RecurrenceType.Random Then
+                Yield d
+                Continue For
+            End If
             If d < info.StartDate Then Continue For
             If info.EndDateType = EndDateType.EndByDate AndAlso d.Date > info.EndDate.Date Then Return
             If info.EndDateType = EndDateType.SpecificNumberOfOccurrences AndAlso count >= info.NumberOfOccurrences Then Return

@@ -187,7 +187,7 @@ Public Class RandomRecurrenceSettings
 
     ''' <summary>
     ''' On the listed dates, each read with Date.Parse in the current culture. The series holds
-    ''' them sorted, from the start on.
+    ''' them sorted, whatever the start and the end.
     ''' </summary>
     Public Function GetValues(dates As String()) As RecurrenceValues
         Dim info As RecurrenceInfo = m_series.Copy()
