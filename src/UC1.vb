@@ -82,7 +82,7 @@ Imports RecurringEmailProp.ConversionRoutines
         Dim myFrmEditOneSchedule As frmEditOneSchedule
         Dim lastLineNumber As Integer
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         ' lastLineNumber holds step markers that appear in the error box. They are not source line
         ' numbers.
@@ -107,7 +107,7 @@ Imports RecurringEmailProp.ConversionRoutines
 
         Exit Sub
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  LastLineNumber: " & CStr(lastLineNumber) & ";  Reason: " & Err.Description, , "RecurringEmail.cmdEmailAdd_Click")
     End Sub
 
@@ -125,7 +125,7 @@ L0:
         Dim myID As Integer
         Dim lastLineNumber As Integer
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         lastLineNumber = 2
         myScheduledEmail = Nothing
@@ -165,7 +165,7 @@ L0:
 
         Exit Sub
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  LastLineNumber: " & CStr(lastLineNumber) & ";  Reason: " & Err.Description, , "RecurringEmail.cmdEmailEdit_Click")
 
     End Sub
@@ -180,7 +180,7 @@ L0:
         Dim lastLineNumber As Integer
         Dim myResult As Boolean
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         lastLineNumber = 2
         myID = CInt(grdScheduledEmail(grdScheduledEmail.RowSel, 0))
@@ -220,7 +220,7 @@ L0:
         myScheduledEmails = Nothing
         Exit Sub
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  LastLineNumber: " & CStr(lastLineNumber) & ";  Reason: " & Err.Description, , "RecurringEmail.cmdEmailDelete_Click")
 
     End Sub
@@ -235,14 +235,14 @@ L0:
     ''' </summary>
     Private Sub cmdConvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConvert.Click
         Dim myOlApp As Outlook.Application
-        Dim myMyCalendarFolder As MAPIFolder
+        Dim myCalendarFolder As MAPIFolder
         Dim myDialog As OpenFileDialog
         Dim myResult As Boolean
         Dim replaceWanted As Boolean
         Dim myReplaceOrAppendWantedForm As frmReplaceOrAppendWanted
         Dim myReply As MsgBoxResult
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         replaceWanted = False
         myReplaceOrAppendWantedForm = New frmReplaceOrAppendWanted
@@ -260,9 +260,9 @@ L0:
 
             myResult = False
             myOlApp = m_host.OutlookApplication
-            myMyCalendarFolder = RecurringEmailProp.ConversionRoutines.GetRecurringEmailCalendar(myOlApp)
-            If (myMyCalendarFolder IsNot Nothing) Then
-                WriteToLog("cmdConvert", "Calendar folder found: " & myMyCalendarFolder.FolderPath)
+            myCalendarFolder = RecurringEmailProp.ConversionRoutines.GetRecurringEmailCalendar(myOlApp)
+            If (myCalendarFolder IsNot Nothing) Then
+                WriteToLog("cmdConvert", "Calendar folder found: " & myCalendarFolder.FolderPath)
                 myResult = ConvertFromAppointments(replaceWanted)
             End If
 
@@ -279,7 +279,7 @@ L0:
                 If myDialog.ShowDialog <> Windows.Forms.DialogResult.OK Then
                     myDialog.Dispose()
                     myDialog = Nothing
-                    myMyCalendarFolder = Nothing
+                    myCalendarFolder = Nothing
                     myOlApp = Nothing
                     Exit Sub
                 End If
@@ -296,13 +296,13 @@ L0:
                 FillGrid()
             End If
 
-            myMyCalendarFolder = Nothing
+            myCalendarFolder = Nothing
             myOlApp = Nothing
         End If
 
         Exit Sub
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, , "RecurringEmail.cmdConvert_Click")
 
     End Sub
@@ -315,7 +315,7 @@ L0:
 
         ' This sub is used to retrieve data values
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         m_initializing = True
 
@@ -337,7 +337,7 @@ L0:
         m_initializing = False
 
         Exit Sub
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.UserControl_Show")
     End Sub
 
@@ -371,8 +371,8 @@ L0:
         grdScheduledEmail.Cols(1).Visible = True
         grdScheduledEmail.Cols(1).DataType = GetType(String)
         ' A non-numeric width setting makes CInt raise. InitializeGrid has no handler of its own,
-        ' so the error surfaces in FillGrid's L0.
-        myWidth = CInt(GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "NextOccurrenceWidth", CStr(110)))
+        ' so the error surfaces in FillGrid's ErrHandler.
+        myWidth = CInt(GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "NextOccurrenceWidth", "110"))
         grdScheduledEmail.Cols(1).Width = myWidth
 
         grdScheduledEmail.Cols(2).Caption = YSUtil_GetHelpForControl(m_langStrings, 100)
@@ -398,9 +398,8 @@ L0:
         Dim lastLineNumber As Integer
         Dim myRepeatInterval As Integer
         Dim nextOccurrenceString As String
-        Dim tempString As String
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         lastLineNumber = 2
         Cursor.Current = Cursors.WaitCursor
@@ -410,8 +409,8 @@ L0:
 
         lastLineNumber = 6
         ' Apply stores the interval text as typed. A non-numeric value makes CInt raise here,
-        ' which jumps to L0 and leaves only the header row in the grid.
-        myRepeatInterval = CInt(GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "TimerInterval", CStr(5)))
+        ' which jumps to ErrHandler and leaves only the header row in the grid.
+        myRepeatInterval = CInt(GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "TimerInterval", "5"))
 
 
         ' while we are refreshing the grid, let's update all the NextDate's before any more processing
@@ -434,11 +433,10 @@ L0:
                 lastLineNumber = 9
                 ' "Series Ended" and empty strings are shown as they are. Anything else is parsed
                 ' with Date.Parse and reformatted with a 12-hour clock, so 14:05 shows as 02:05:00
-                ' PM. An unparsable string jumps to L0.
+                ' PM. An unparsable string jumps to ErrHandler.
                 If (nextOccurrenceString <> "Series Ended") Then
                     If (nextOccurrenceString <> "") Then
-                        tempString = Date.Parse(nextOccurrenceString).ToString("MM/dd/yyyy hh:mm:ss tt")
-                        nextOccurrenceString = tempString
+                        nextOccurrenceString = Date.Parse(nextOccurrenceString).ToString("MM/dd/yyyy hh:mm:ss tt")
                     End If
                 End If
 
@@ -479,7 +477,7 @@ L0:
 
         Exit Sub
 
-L0:
+ErrHandler:
         Cursor.Current = Cursors.Default
         YSUtil_MsgBox("Error occurred at line " & lastLineNumber & ".  Reason: " & Err.Description, , "RecurringEmail.FillGrid")
     End Sub
@@ -500,7 +498,7 @@ L0:
     ''' LoadValues clears m_initializing itself, so m_isDirty is cleared again after it returns.
     ''' </summary>
     Public Sub SetHost(ByRef theHost As Object) Implements ElnetoInterfaceEngine.IModulePropAPI.SetHost
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         m_host = theHost
         m_engine = m_host.engine
@@ -516,7 +514,7 @@ L0:
         m_initializing = False
 
         Exit Sub
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.SetHost")
     End Sub
 
@@ -571,9 +569,9 @@ L0:
     ''' </summary>
     Public Sub LoadValues() Implements ElnetoInterfaceEngine.IModulePropAPI.LoadValues
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
-        Dim templateFullPathName As String
+        Dim backupFullPathName As String
         Dim myReply As MsgBoxResult
 
         m_initializing = True
@@ -592,23 +590,23 @@ L0:
         End If
 
         chkTimerEnabled.Checked = CBool(GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "TimerEnabled", "True"))
-        txtTimerGranularity.Text = GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "TimerInterval", CStr(5))
+        txtTimerGranularity.Text = GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "TimerInterval", "5")
         chkDoNotPrompt.Checked = CBool(GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "DoNotPrompt", "False"))
         ' Stored values come from the combo's own list, "Always" or "Never".
         cboLateEmailSendOptions.Text = GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "LateEmailSendOptions", "Always")
 
         chkPromptForBackup.Checked = CBool(GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "AutomaticBackupWanted", "True"))
         If chkPromptForBackup.Checked Then
-            templateFullPathName = YSUtil_GetAppDataFolder() & "ScheduledEmailsBackup.zip"
+            backupFullPathName = YSUtil_GetAppDataFolder() & "ScheduledEmailsBackup.zip"
             ' The prompt is shown only when the checkbox is on and AutomaticBackupNeeded agrees.
-            If AutomaticBackupNeeded(templateFullPathName) Then
+            If AutomaticBackupNeeded(backupFullPathName) Then
                 WriteToLog("LoadValues", "Automatic backup needed")
                 myReply = MsgBox(YSUtil_GetHelpForControl(m_langStrings, 101), MsgBoxStyle.YesNo, "Schedule Recurring Email " & YSUtil_GetHelpForControl(m_langStrings, 102))
                 If (myReply = MsgBoxResult.Yes) Then
-                    If BackupToZipFile(templateFullPathName) Then
-                        MsgBox(YSUtil_GetHelpForControl(m_langStrings, 103) & templateFullPathName, , "Schedule Recurring Email")
+                    If BackupToZipFile(backupFullPathName) Then
+                        MsgBox(YSUtil_GetHelpForControl(m_langStrings, 103) & backupFullPathName, , "Schedule Recurring Email")
                     Else
-                        MsgBox(YSUtil_GetHelpForControl(m_langStrings, 104) & templateFullPathName, , "Schedule Recurring Email")
+                        MsgBox(YSUtil_GetHelpForControl(m_langStrings, 104) & backupFullPathName, , "Schedule Recurring Email")
                     End If
                 End If
             End If
@@ -617,7 +615,7 @@ L0:
         m_initializing = False
         Exit Sub
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, , "RecurringEmail.LoadValues")
     End Sub
 
@@ -640,7 +638,7 @@ L0:
     ''' The grid is refilled each time the panel is shown, so changes saved elsewhere appear.
     ''' </summary>
     Private Sub UC1_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         If Me.Visible = True Then
             WriteToLog("UC1_VisibleChanged", "Prop is now visible")
@@ -651,7 +649,7 @@ L0:
 
         Exit Sub
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.UC1.VisibleChanged")
 
     End Sub
@@ -669,7 +667,7 @@ L0:
         Dim myOlApp As Outlook.Application
         Dim lastLineNumber As Integer
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         lastLineNumber = 2
         myScheduledEmail = Nothing
@@ -710,7 +708,7 @@ L0:
 
         Exit Sub
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  LastLineNumber: " & CStr(lastLineNumber) & ";  Reason: " & Err.Description, , "RecurringEmail.cmdTestButton_Click")
     End Sub
 
@@ -719,29 +717,29 @@ L0:
     ''' zip is written.
     ''' </summary>
     Private Sub btnBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackup.Click
-        Dim templateFullPathName As String
+        Dim backupFullPathName As String
         Dim myReply As Microsoft.VisualBasic.MsgBoxResult
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
-        templateFullPathName = YSUtil_GetAppDataFolder() & "ScheduledEmailsBackup.zip"
+        backupFullPathName = YSUtil_GetAppDataFolder() & "ScheduledEmailsBackup.zip"
 
-        If My.Computer.FileSystem.FileExists(templateFullPathName) Then
+        If My.Computer.FileSystem.FileExists(backupFullPathName) Then
             myReply = MsgBox(YSUtil_GetHelpForControl(m_langStrings, 105), MsgBoxStyle.YesNo, "Schedule Recurring Email " & YSUtil_GetHelpForControl(m_langStrings, 102))
             If (myReply = MsgBoxResult.No) Then
                 Exit Sub
             End If
         End If
 
-        If BackupToZipFile(templateFullPathName) Then
-            MsgBox(YSUtil_GetHelpForControl(m_langStrings, 106) & templateFullPathName, , "Schedule Recurring Email")
+        If BackupToZipFile(backupFullPathName) Then
+            MsgBox(YSUtil_GetHelpForControl(m_langStrings, 106) & backupFullPathName, , "Schedule Recurring Email")
         Else
-            MsgBox(YSUtil_GetHelpForControl(m_langStrings, 104) & templateFullPathName, , "Schedule Recurring Email")
+            MsgBox(YSUtil_GetHelpForControl(m_langStrings, 104) & backupFullPathName, , "Schedule Recurring Email")
         End If
 
         Exit Sub
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.Backup")
 
     End Sub
@@ -756,11 +754,11 @@ L0:
         Dim myScheduledEmails As RecurringEmailShared.CScheduledEmails
         Dim myScheduledEmail As RecurringEmailShared.CScheduledEmail
         Dim myIndex As Integer
-        Dim mySourceFile As String
-        Dim myTargetFile As String
+        Dim myDefaultXmlFile As String
+        Dim myXmlFile As String
         Dim lastLineNumber As Integer
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         BackupToZipFile = False
 
@@ -799,11 +797,11 @@ L0:
             Next
 
             ' Add the ScheduledEmails.xml file
-            mySourceFile = YSUtil_GetAppDataFolder() & "ScheduledEmails.xml" ' default
+            myDefaultXmlFile = YSUtil_GetAppDataFolder() & "ScheduledEmails.xml" ' default
             ' The FileSettingsLocation setting, when present, overrides the default XML path.
-            myTargetFile = GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "FileSettingsLocation", mySourceFile) ' stated location
+            myXmlFile = GetSetting(YSUtil_GetAppTitle(), "RecurringEmail", "FileSettingsLocation", myDefaultXmlFile) ' stated location
             lastLineNumber = 10
-            myZipFile.Entries.Add(myTargetFile)
+            myZipFile.Entries.Add(myXmlFile)
 
         Else
             Err.Raise(vbObjectError, , "Could not load scheduled emails")
@@ -826,7 +824,7 @@ L0:
 
 ' Rollback runs in a fixed order. The zip is closed first so its file can be deleted. The partial
 ' zip is deleted before the old backup is renamed back, because both use the same name.
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred at line " & CStr(lastLineNumber) & ".  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.BackupToZipFile")
 
         If myZipFile IsNot Nothing Then
@@ -859,7 +857,7 @@ L0:
         Dim functionName As String
 
         AutomaticBackupNeeded = False
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         If Not My.Computer.FileSystem.FileExists(backupFileName) Then
 
@@ -890,7 +888,7 @@ L0:
         End If
 
         Exit Function
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred checking " & backupFileName & ".  Reason: " & Err.Description, , functionName & ".AutomaticBackupNeeded")
         Exit Function
 
@@ -911,10 +909,10 @@ L0:
         Dim myZipEntry As C1.C1Zip.C1ZipEntry
         Dim extractToFullPath As String
         Dim extractFileName As String
-        Dim tempFolder As String
+        Dim appDataFolder As String
         Dim updateXmlWanted As Boolean
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         myDialog.Multiselect = False
         myDialog.FileName = "ScheduledEmailsBackup.zip"
@@ -926,9 +924,9 @@ L0:
             Exit Sub
         End If
 
-        tempFolder = YSUtil_GetAppDataFolder()
-        If Not My.Computer.FileSystem.DirectoryExists(tempFolder) Then
-            My.Computer.FileSystem.CreateDirectory(tempFolder)
+        appDataFolder = YSUtil_GetAppDataFolder()
+        If Not My.Computer.FileSystem.DirectoryExists(appDataFolder) Then
+            My.Computer.FileSystem.CreateDirectory(appDataFolder)
         End If
 
         myZipFileName = myDialog.FileName
@@ -939,7 +937,7 @@ L0:
         For myIndex = 0 To myZipFile.Entries.Count - 1
             myZipEntry = myZipFile.Entries(myIndex)
             extractFileName = Path.GetFileName(myZipEntry.FileName)
-            extractToFullPath = tempFolder & extractFileName
+            extractToFullPath = appDataFolder & extractFileName
             myZipEntry.Extract(extractToFullPath)
             myZipEntry = Nothing
         Next
@@ -948,7 +946,7 @@ L0:
 
         myScheduledEmails = New RecurringEmailShared.CScheduledEmails()
         If myScheduledEmails.Load Then
-            WriteToLog("btnRestore.Click", "Updating XML to folder '" & tempFolder & "'")
+            WriteToLog("btnRestore.Click", "Updating XML to folder '" & appDataFolder & "'")
             updateXmlWanted = False
             For myIndex = 0 To myScheduledEmails.Count() - 1
 
@@ -957,7 +955,7 @@ L0:
                 If Not My.Computer.FileSystem.FileExists(myScheduledEmail.TemplateFilePath) Then
                     ' Example: a missing X:\Old\Weekly.msg becomes the app data folder path
                     ' followed by Weekly.msg.
-                    myScheduledEmail.TemplateFilePath = tempFolder & Path.GetFileName(myScheduledEmail.TemplateFilePath)
+                    myScheduledEmail.TemplateFilePath = appDataFolder & Path.GetFileName(myScheduledEmail.TemplateFilePath)
                     updateXmlWanted = True
                 End If
 
@@ -979,7 +977,7 @@ L0:
 
         Exit Sub
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.Restore")
         If myZipFile IsNot Nothing Then
             myZipFile.Close()
@@ -1002,10 +1000,10 @@ L0:
         Dim myIndex As Integer
         Dim myOlText As String
         Dim lastLineNumber As Integer
-        Dim myIndex2 As Integer
+        Dim myEmailIndex As Integer
         Dim myString As String
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         lastLineNumber = 2
 
@@ -1023,8 +1021,8 @@ L0:
         ' is on and nothing converts, the saved list ends up empty.
         If replaceWanted Then
             ' Removing from the end keeps the indices not yet visited valid.
-            For myIndex2 = mySEList.Count - 1 To 0 Step -1
-                mySEList.Remove(mySEList.Item(myIndex2).ID)
+            For myEmailIndex = mySEList.Count - 1 To 0 Step -1
+                mySEList.Remove(mySEList.Item(myEmailIndex).ID)
             Next
         End If
 
@@ -1108,7 +1106,7 @@ L0:
         myOlApp = Nothing
         Exit Function
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred at line " & lastLineNumber & ".  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.ConvertFromAppointments")
         Exit Function
     End Function
@@ -1117,7 +1115,7 @@ L0:
     ''' <summary>
     ''' Extracts the zip flat into an SRETemp folder beside it, deleting any earlier SRETemp first.
     ''' It then opens each "Recurrence - *.msg" file as an appointment and converts it. The result
-    ''' is set True up front, so the L0 path also returns True.
+    ''' is set True up front, so the ErrHandler path also returns True.
     ''' </summary>
     Public Function ConvertFromZipFile(ByVal myZipFileName As String, Optional ByVal replaceWanted As Boolean = True) As Boolean
         Dim myZipFile As C1ZipFile
@@ -1137,10 +1135,10 @@ L0:
         Dim myResult As Boolean
         Dim myString As String
         Dim lastLineNumber As Integer
-        Dim myIndex2 As Integer
-        Dim myIndex3 As Integer
+        Dim myEmailIndex As Integer
+        Dim myFileIndex As Integer
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         ConvertFromZipFile = True
         WriteToLog("ConvertFromZipFile", "Converting from " + myZipFileName)
@@ -1182,8 +1180,8 @@ L0:
         If myResult Then
 
             If replaceWanted Then
-                For myIndex2 = mySEList.Count - 1 To 0 Step -1
-                    mySEList.Remove(mySEList.Item(myIndex2).ID)
+                For myEmailIndex = mySEList.Count - 1 To 0 Step -1
+                    mySEList.Remove(mySEList.Item(myEmailIndex).ID)
                 Next
             End If
 
@@ -1196,9 +1194,9 @@ L0:
             myFileList.FileNameMask = "Recurrence*.msg"
             lastLineNumber = 10
             ' CFileList is indexed from 1 to FileCount.
-            For myIndex3 = 1 To myFileList.FileCount
+            For myFileIndex = 1 To myFileList.FileCount
 
-                thisMsgFile = myFileList.FileName(myIndex3)
+                thisMsgFile = myFileList.FileName(myFileIndex)
                 ' The mask also matches names such as "RecurrenceX.msg". Only names beginning with
                 ' "Recurrence - " are converted.
                 If thisMsgFile.StartsWith("Recurrence - ") Then
@@ -1208,7 +1206,7 @@ L0:
 
                     If myOlAppt IsNot Nothing Then
 
-                        lblConvertStatus.Text = YSUtil_GetHelpForControl(m_langStrings, 109) & myIndex3 & YSUtil_GetHelpForControl(m_langStrings, 110) & myFileList.FileCount
+                        lblConvertStatus.Text = YSUtil_GetHelpForControl(m_langStrings, 109) & myFileIndex & YSUtil_GetHelpForControl(m_langStrings, 110) & myFileList.FileCount
 
                         lblConvertStatus.Refresh()
 
@@ -1275,7 +1273,7 @@ L0:
         mySEList = Nothing
         Return True
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred at line " & lastLineNumber & ". Reason: " & Err.Description, , "RecurringEmail.ConvertFromZipFile")
         If myZipFile IsNot Nothing Then
             myZipFile.Close()
@@ -1298,7 +1296,7 @@ L0:
         Dim myTargetFolderPath As String
         Dim lastLineNumber As Integer
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         GetEmailTemplatePath = "" ' failure default
         WriteToLog("GetEmailTemplatePath", "msgFolderPath: " + msgFolderPath)
@@ -1316,9 +1314,8 @@ L0:
 
                 ' Copy the existing template file to our app settings folder
                 myTargetFolderPath = Path.GetDirectoryName(YSUtil_GetAppDataFolder())
-                mySourceFileName = Path.GetDirectoryName(mySourceFullPathName)
                 myTargetFullPathName = mySourceFullPathName
-                If (mySourceFileName = myTargetFolderPath) Then
+                If (myFolderPath = myTargetFolderPath) Then
                     ' Nothing to do -- it's already been copied 
                     WriteToLog("GetEmailTemplatePath", "Already found: " + mySourceFullPathName)
                 Else
@@ -1371,7 +1368,7 @@ L0:
             End If
         End If
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred at " & CStr(lastLineNumber) & ".  Reason: " & Err.Description, , "RecurringEmail.GetEmailTemplatePath")
         Exit Function
     End Function
@@ -1387,7 +1384,7 @@ L0:
         Dim myFileName As String
         Dim myFullPathName As String
 
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         myFullPathName = candidateFullPathName
         myFolderName = Path.GetDirectoryName(candidateFullPathName)
@@ -1400,7 +1397,7 @@ L0:
 
         Return myFullPathName
 
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.GetUniqueTemplateFilename")
         Return candidateFullPathName
     End Function
@@ -1409,11 +1406,9 @@ L0:
     ''' The error state is always empty here. Passing an empty name clears the host's hot help.
     ''' </summary>
     Private Sub RefreshErrorState()
-        Dim myEmptyHotHelp As String
 
         m_errorState = ""
-        myEmptyHotHelp = ""
-        HandleMouseMove(myEmptyHotHelp)
+        HandleMouseMove("")
 
     End Sub
 
@@ -1500,11 +1495,11 @@ L0:
     End Sub
 
 
-    Private Sub chkDoNotPromptEnabled_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDoNotPrompt.CheckedChanged
+    Private Sub chkDoNotPrompt_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDoNotPrompt.CheckedChanged
         SetDirty()
     End Sub
 
-    Private Sub cboLateEmailHandling_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboLateEmailSendOptions.SelectedIndexChanged
+    Private Sub cboLateEmailSendOptions_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboLateEmailSendOptions.SelectedIndexChanged
         SetDirty()
     End Sub
 

@@ -26,7 +26,7 @@ Public Class frmReplaceOrAppendWanted
     Private Sub frmReplaceOrAppendWanted_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Any failure in theming or string loading only shows a message; the form still opens, and
         ' controls not yet set keep their designer texts.
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         YSUtil_SetTheme(Me)
 
@@ -34,7 +34,7 @@ Public Class frmReplaceOrAppendWanted
         YSUtil_LoadLanguageStrings(m_langStrings, "RecurringEmail")
         SetControlsWithLocalStrings()
         Exit Sub
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred loading form.  Reason: " & Err.Description, MsgBoxResult.Ok, "RecurringEmail.frmReplaceOrAppendWanted.Load")
     End Sub
     Private Sub SetControlsWithLocalStrings()
