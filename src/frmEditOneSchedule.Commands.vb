@@ -320,7 +320,7 @@ ErrHandler:
 		Dim sMsg As String
 		Dim olItem As Object
 		Dim sFileName As String
-		Dim sFolderPath As String
+		Dim sFullPath As String
 		Dim intLastLineNumber As Integer
 		Dim sSubject As String
 
@@ -339,8 +339,7 @@ ErrHandler:
 			Case System.Windows.Forms.DialogResult.OK
 				sFileName = OpenFileDialog1.FileName
 				sSubject = Path.GetFileName(sFileName)
-				' sFolderPath holds the full path of the chosen file, not a folder.
-				sFolderPath = Path.GetFullPath(sFileName)
+				sFullPath = Path.GetFullPath(sFileName)
 				WriteToLog("cmdChooseFiles.Click", "Reassigning to filename " & sFileName)
 			Case Else 'Cancel
 				Exit Sub
@@ -355,7 +354,7 @@ ErrHandler:
 		intLastLineNumber = 18
 
 		'Load contents of template file into form
-		sFilename = sFolderPath
+		sFilename = sFullPath
 
 		' An .oft is converted to a .msg in the same folder. A .msg is used directly as the
 		' template.
@@ -420,7 +419,6 @@ ErrHandler:
 
 		On Error GoTo ErrHandler
 
-		Dim intFoundPos As Integer
 		Dim scheduledEmails As CScheduledEmails
 		Dim scheduledEmail As CScheduledEmail
 		Dim sMsg As String

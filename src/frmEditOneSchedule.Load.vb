@@ -12,13 +12,13 @@ Partial Friend Class frmEditOneSchedule
 
 	Private Sub frmEditOneSchedule_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		' Any error skips the remaining loading, including centering the form.
-		On Error GoTo L0
+		On Error GoTo ErrHandler
 		
 		Dim i As Integer
         Dim seriesInfo As String
 
 		' This stays True while the controls are filled and is reset only on the normal exit, not
-		' when an error jumps to L0.
+		' when an error jumps to ErrHandler.
 		m_initializing = True
         YSUtil_SetTheme(Me)
         YSUtil_LoadLanguageStrings(m_langStrings, "RecurringEmail")
@@ -186,12 +186,12 @@ Partial Friend Class frmEditOneSchedule
         YSUtil_CenterForm(Me)
 		m_initializing = False
 		Exit Sub
-L0: 
+ErrHandler: 
         YSUtil_MsgBox("Error occurred loading form.  Reason: " + Err.Description, vbOK, "RecurringEmail.frmEditOneSchedule.Load")
 	End Sub
 
     Private Sub LoadComboBoxes()
-        On Error GoTo L0
+        On Error GoTo ErrHandler
 
         LoadMonthDay()
         LoadMonthWeekdayOccurence()
@@ -205,7 +205,7 @@ L0:
         LoadYearDayMonth()
 
         Return
-L0:
+ErrHandler:
         YSUtil_MsgBox("Error occurred.  Reason: " + Err.Description, vbOK, "RecurringEmail.LoadComboBoxes")
     End Sub
 
@@ -320,57 +320,56 @@ L0:
     'non-existing file is found.
     'Returns a non-existing filepath
     Private Function PrepareFilename(path As String, suggestedFileName As String) As String
-        On Error GoTo L0
-        ' J marks how far the function got and is reported in the error message.
-        Dim J As Integer = 2
+        On Error GoTo ErrHandler
+        ' intLastLineNumber marks how far the function got and is reported in the error message.
+        Dim intLastLineNumber As Integer = 2
         Dim retFile, file As String
-        Dim numPeriods As Integer
+        Dim periodPosition As Integer
         Dim partOne, partTwo As String
 
         Dim i As Integer
 
         retFile = path + suggestedFileName
-        J = 4
+        intLastLineNumber = 4
         ' If an error occurs after this line, the caller gets the unsuffixed path set here; before
         ' it, the result is Nothing.
         PrepareFilename = retFile
 
         i = 1
-        J = 6
+        intLastLineNumber = 6
 
         ' Dir returns an empty string when nothing matches, which ends the loop.
         Do While Dir(retFile) <> ""
-            J = 8
+            intLastLineNumber = 8
             file = suggestedFileName
 
             'find the position of the final period
-            numPeriods = InStrRev(file, ".")
-            If numPeriods = 0 Then
+            periodPosition = InStrRev(file, ".")
+            If periodPosition = 0 Then
                 ' The suffix is always built from the original name, so numbers replace each other
                 ' rather than pile up: "report-1.txt", then "report-2.txt".
                 retFile = path + suggestedFileName + "-" + CStr(i)
             Else
-                partOne = Mid(file, 1, numPeriods - 1)
-                partTwo = Mid(file, numPeriods, Len(file) - numPeriods + 1)
+                partOne = Mid(file, 1, periodPosition - 1)
+                partTwo = Mid(file, periodPosition, Len(file) - periodPosition + 1)
 
                 retFile = path + partOne + "-" + CStr(i) + partTwo
             End If
             i = i + 1
-            J = 10
+            intLastLineNumber = 10
         Loop
 
         Return retFile
 
-L0:
-        YSUtil_MsgBox("Error occurred.  LastLineNumber: " + CType(J, String) + "; Reason: " + Err.Description, 0, "RecurringEmail.PrepareFilename")
+ErrHandler:
+        YSUtil_MsgBox("Error occurred.  LastLineNumber: " + CType(intLastLineNumber, String) + "; Reason: " + Err.Description, MsgBoxStyle.OkOnly, "RecurringEmail.PrepareFilename")
         Err.Clear()
     End Function
 	
 	Private Function GetFirstOccurrence(ByVal seriesInfo As String) As String
-		On Error GoTo L0
+		On Error GoTo ErrHandler
 		
-		'UPGRADE_NOTE: DateAdded was upgraded to DateAdded_Renamed.
-		Dim dateAdded_Renamed As Date
+		Dim dateAdded As Date
 		Dim datePart As Date
 		Dim timePart As Date
 		
@@ -379,20 +378,20 @@ L0:
 		
 		' The date comes from DTPicker3 and the time from DTPicker1, and milliseconds are dropped;
 		' a date of the 3rd with a time of 14:30:05 gives the 3rd at 14:30:05.
-		dateAdded_Renamed = New Date(datePart.Year, datePart.Month, datePart.Day, timePart.Hour, timePart.Minute, timePart.Second)
+		dateAdded = New Date(datePart.Year, datePart.Month, datePart.Day, timePart.Hour, timePart.Minute, timePart.Second)
 
 		' A start still in the future is the first occurrence itself, returned as short date plus
 		' short time; otherwise the helper works out the next date from the series.
-		If dateAdded_Renamed > Now Then
-            Return dateAdded_Renamed.ToShortDateString & " " & dateAdded_Renamed.ToShortTimeString
+		If dateAdded > Now Then
+            Return dateAdded.ToShortDateString & " " & dateAdded.ToShortTimeString
         End If
 
-        Return RecurrenceHelper.GetNextDateIfNotExpired(dateAdded_Renamed, seriesInfo)
+        Return RecurrenceHelper.GetNextDateIfNotExpired(dateAdded, seriesInfo)
 
 ' On error both messages are shown and the function returns Nothing.
-L0: 
+ErrHandler: 
         YSUtil_MsgBox("Error occurred.  Reason: " + Err.Description, vbOK, "RecurringEmail.GetFirstOccurrence")
-        YSUtil_MsgBox("Parameters: " & dateAdded_Renamed & "; " & seriesInfo, vbOK, "RecurringEmail.GetFirstOccurrence")
+        YSUtil_MsgBox("Parameters: " & dateAdded & "; " & seriesInfo, vbOK, "RecurringEmail.GetFirstOccurrence")
 	End Function
 	
 End Class

@@ -118,8 +118,7 @@ Partial Friend Class frmEditOneSchedule
     ''' </summary>
     Private Sub frmEditOneSchedule_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-        ' 27 is the ASCII code for Escape.
-        If KeyAscii = 27 Then
+        If KeyAscii = Keys.Escape Then
             ' This calls the Cancel button's click handler directly, with cmdCancel as the sender.
             ' Whatever that handler does to close or reset the dialog also happens here.
             Call cmdCancel_Click(cmdCancel, New System.EventArgs())

@@ -212,7 +212,7 @@ Partial Friend Class frmEditOneSchedule
 
             ' Reached only when no repeat box is checked. Entry 146 of the language strings holds
             ' the prompt, and sValues stays Nothing, so an empty string is returned.
-            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(146)), MsgBoxStyle.OkOnly, "Schedule Recurring Email")
+            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 146), MsgBoxStyle.OkOnly, "Schedule Recurring Email")
         End If
 
         Dim ThisString As String = ""
