@@ -71,11 +71,11 @@ Module ConversionRoutines
         Dim iProgress As Integer = 2
         ' The stored value is the Outlook EntryID of the calendar folder. GetSetting reads it from
         ' the per-user VB program settings in the registry.
-        Dim strCalendarGuid As String = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "RecurringEmail", _
+        Dim strCalendarEntryId As String = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "RecurringEmail", _
                 m_prefCalendarEntryId, "")
 
         'Exit if no calendar identified yet
-        If strCalendarGuid = "" Then Return olCalendar
+        If strCalendarEntryId = "" Then Return olCalendar
 
         iProgress = 12
         Dim olNamespace As Outlook.NameSpace = olApp.GetNamespace("MAPI")
@@ -87,7 +87,7 @@ Module ConversionRoutines
         ' box.
         On Error Resume Next
         Dim olUserCalendar As MAPIFolder = olNamespace.GetFolderFromID( _
-                strCalendarGuid, System.Reflection.Missing.Value)
+                strCalendarEntryId, System.Reflection.Missing.Value)
 
         iProgress = 16
         If olUserCalendar Is Nothing Then
@@ -113,7 +113,7 @@ Module ConversionRoutines
 ErrHandler:
         Dim strMsg As String = "Error occurred.  LastLineNumber: " & iProgress & _
                     "; Reason: " & Err.Description
-        CYSUtil.YSUtil_MsgBox(strMsg, 0, "RecurringEmail.GetRecurringEmailCalendar")
+        CYSUtil.YSUtil_MsgBox(strMsg, MsgBoxStyle.OkOnly, "RecurringEmail.GetRecurringEmailCalendar")
 
     End Function
 
@@ -199,7 +199,7 @@ ErrHandler:
                     Else
                         strErr = "Error occurred setting olAppt.  TypeName: " _
                                 & CYSUtil.OutlookTypeName(olItem) & ";  Reason: " & strErr
-                        CYSUtil.YSUtil_MsgBox(strErr, 0, "RecurringEmail.GetMasterAppointments")
+                        CYSUtil.YSUtil_MsgBox(strErr, MsgBoxStyle.OkOnly, "RecurringEmail.GetMasterAppointments")
                     End If
 
                     On Error GoTo ErrHandler
@@ -232,7 +232,7 @@ ErrHandler:
 ErrHandler:
         strErr = "Error Occurred.  LastLineNumber: " & iProgress & _
                     "; Reason: " & Err.Description
-        CYSUtil.YSUtil_MsgBox(strErr, 0, "RecurringEmail.GetMasterAppointments")
+        CYSUtil.YSUtil_MsgBox(strErr, MsgBoxStyle.OkOnly, "RecurringEmail.GetMasterAppointments")
 
         If iProgress = 16 Then
             'Provides additional feedback if running Outlook 2000
@@ -290,7 +290,7 @@ ErrHandler:
             Dim strTemplatePath As String
             Dim strMsg As String = "Error occurred.  No email template can be found at " _
                     & strFilePath
-            CYSUtil.YSUtil_MsgBox(strMsg, 0, "RecurringEmail.GetTemplateFilePath")
+            CYSUtil.YSUtil_MsgBox(strMsg, MsgBoxStyle.OkOnly, "RecurringEmail.GetTemplateFilePath")
 
             ' GetFileName keeps only the name, so any directory given in the body is dropped for
             ' the fallback.
@@ -298,12 +298,12 @@ ErrHandler:
 
             'No more tries
             iProgress = 8
-            CYSUtil.YSUtil_MsgBox("Looking at " & strTemplatePath, 0,
+            CYSUtil.YSUtil_MsgBox("Looking at " & strTemplatePath, MsgBoxStyle.OkOnly,
                                   "RecurringEmail.GetTemplateFilePath")
             If Not My.Computer.FileSystem.FileExists(strTemplatePath) Then
                 strMsg = "Error occurred.  No email template can be found at " & strTemplatePath & _
                             ControlChars.NewLine & "Please edit this template to create it."
-                CYSUtil.YSUtil_MsgBox(strMsg, 0, "RecurringEmail.GetTemplateFilePath")
+                CYSUtil.YSUtil_MsgBox(strMsg, MsgBoxStyle.OkOnly, "RecurringEmail.GetTemplateFilePath")
                 strTemplatePath = ""
             End If
 
@@ -517,22 +517,22 @@ ErrHandler:
     Public Function GetRecurrencePattern(ByVal olAppt As AppointmentItem) As String
         On Error GoTo ErrHandler
 
-        Dim m_recurrenceSettings As DailyRecurrenceSettings = Nothing
-        Dim m_weekRecurrenceSettings As WeeklyRecurrenceSettings = Nothing
-        Dim m_monthRecurrenceSettings As MonthlyRecurrenceSettings = Nothing
-        Dim m_yearRecurrenceSettings As YearlyRecurrenceSettings = Nothing
-        Dim m_randomRecurrenceSettings As RandomRecurrenceSettings = Nothing
-        Dim m_hourlyRecurrenceSettings As HourlyRecurrenceSettings = Nothing
+        Dim dailyRecurrenceSettings As DailyRecurrenceSettings = Nothing
+        Dim weeklyRecurrenceSettings As WeeklyRecurrenceSettings = Nothing
+        Dim monthlyRecurrenceSettings As MonthlyRecurrenceSettings = Nothing
+        Dim yearlyRecurrenceSettings As YearlyRecurrenceSettings = Nothing
+        Dim randomRecurrenceSettings As RandomRecurrenceSettings = Nothing
+        Dim hourlyRecurrenceSettings As HourlyRecurrenceSettings = Nothing
 
         Dim tempStartDate, tempEndDate, tempStartDateWithTime, tempEndRepeatDate As Date
-        Dim tempInterval, tempOccurrences, tempBaseValue As Integer
+        Dim tempInterval, tempOccurrences As Integer
         Dim dayOfWeekMask As SelectedDayOfWeekValues
         Dim dayOfMonth As Integer
         Dim monthlySpecificFirstPart As MonthlySpecificDatePartOne
         Dim monthlySpecificSecondPart As MonthlySpecificDatePartTwo
         Dim yearlySpecificFirstPart As YearlySpecificDatePartOne
         Dim yearlySpecificSecondPart As YearlySpecificDatePartTwo
-        Dim yearlySpecifcThirdPart As YearlySpecificDatePartThree
+        Dim yearlySpecificThirdPart As YearlySpecificDatePartThree
         Dim sItem As String
         Dim arrItems() As String = {ControlChars.NewLine}
         Dim iProgress As Integer = 2
@@ -554,7 +554,6 @@ ErrHandler:
             tempEndRepeatDate = tempEndDate
 
             Dim intOutlookRepeatType As Integer = recurrencePattern.RecurrenceType
-            Dim strTempMsg As String
 
             If _
                     intOutlookRepeatType = Microsoft.Office.Interop.Outlook.OlRecurrenceType.olRecursDaily Then
@@ -564,33 +563,32 @@ ErrHandler:
                 ' Occurrences count, otherwise the pattern end date.
                 If recurrencePattern.NoEndDate Then
                     'Open ended
-                    m_recurrenceSettings = New DailyRecurrenceSettings(tempStartDateWithTime)
+                    dailyRecurrenceSettings = New DailyRecurrenceSettings(tempStartDateWithTime)
                 ElseIf recurrencePattern.Occurrences > 0 Then
                     'Has occurrences
                     tempOccurrences = recurrencePattern.Occurrences
-                    m_recurrenceSettings = New DailyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
+                    dailyRecurrenceSettings = New DailyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
                 Else
-                    m_recurrenceSettings = New DailyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
+                    dailyRecurrenceSettings = New DailyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
                 End If
 
                 tempInterval = recurrencePattern.Interval
-                strTempMsg = "Interval: " & tempInterval
-                WriteToLog("GetRecurrencePattern", strTempMsg)
+                WriteToLog("GetRecurrencePattern", "Interval: " & tempInterval)
                 ' Interval counts days here, so 2 means every other day.
-                recurrenceValues = m_recurrenceSettings.GetValues(tempInterval)
+                recurrenceValues = dailyRecurrenceSettings.GetValues(tempInterval)
                     ElseIf _
                             intOutlookRepeatType = Microsoft.Office.Interop.Outlook.OlRecurrenceType.olRecursWeekly Then
 
                         iProgress = 70
                         If recurrencePattern.NoEndDate Then
                             'Open ended
-                            m_weekRecurrenceSettings = New WeeklyRecurrenceSettings(tempStartDateWithTime)
+                            weeklyRecurrenceSettings = New WeeklyRecurrenceSettings(tempStartDateWithTime)
                         ElseIf recurrencePattern.Occurrences > 0 Then
                             'Has occurrences
                             tempOccurrences = recurrencePattern.Occurrences
-                            m_weekRecurrenceSettings = New WeeklyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
+                            weeklyRecurrenceSettings = New WeeklyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
                         Else
-                            m_weekRecurrenceSettings = New WeeklyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
+                            weeklyRecurrenceSettings = New WeeklyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
                         End If
 
                         dayOfWeekMask = New SelectedDayOfWeekValues
@@ -621,7 +619,7 @@ ErrHandler:
                         End If
 
                         tempInterval = recurrencePattern.Interval
-                        recurrenceValues = m_weekRecurrenceSettings.GetValues(tempInterval, dayOfWeekMask)
+                        recurrenceValues = weeklyRecurrenceSettings.GetValues(tempInterval, dayOfWeekMask)
 
                     ElseIf _
                             intOutlookRepeatType = Microsoft.Office.Interop.Outlook.OlRecurrenceType.olRecursMonthNth OrElse _
@@ -630,20 +628,20 @@ ErrHandler:
                         iProgress = 80
                         If recurrencePattern.NoEndDate Then
                             'Open ended
-                            m_monthRecurrenceSettings = New MonthlyRecurrenceSettings(tempStartDateWithTime)
+                            monthlyRecurrenceSettings = New MonthlyRecurrenceSettings(tempStartDateWithTime)
                         ElseIf recurrencePattern.Occurrences > 0 Then
                             'Has occurrences
                             tempOccurrences = recurrencePattern.Occurrences
-                            m_monthRecurrenceSettings = New MonthlyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
+                            monthlyRecurrenceSettings = New MonthlyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
                         Else
-                            m_monthRecurrenceSettings = New MonthlyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
+                            monthlyRecurrenceSettings = New MonthlyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
                         End If
 
                         If intOutlookRepeatType = Microsoft.Office.Interop.Outlook.OlRecurrenceType.olRecursMonthly Then
                             iProgress = 85
                             tempInterval = recurrencePattern.Interval
                             dayOfMonth = recurrencePattern.DayOfMonth
-                            recurrenceValues = m_monthRecurrenceSettings.GetValues(dayOfMonth, tempInterval)
+                            recurrenceValues = monthlyRecurrenceSettings.GetValues(dayOfMonth, tempInterval)
                         Else
                             iProgress = 90
                             tempInterval = recurrencePattern.Interval
@@ -691,9 +689,8 @@ ErrHandler:
                             'sets the actual month and year, when saved, to the initial date within the set recurrence pattern.  The adjustmentvalue
                             'is used to determine the correction of the 10/13/2013 date to an amount needed to subtract it to 2/13/2013, so the
                             'month will save as 2/9/2013 until 3/20/2013 instead of 9/13/2013 until 10/20/2013 for the recurrence pattern.
-                            tempBaseValue = 0
-                            m_monthRecurrenceSettings.AdjustmentValue = tempBaseValue
-                            recurrenceValues = m_monthRecurrenceSettings.GetValues(monthlySpecificFirstPart, monthlySpecificSecondPart, tempInterval)
+                            monthlyRecurrenceSettings.AdjustmentValue = 0
+                            recurrenceValues = monthlyRecurrenceSettings.GetValues(monthlySpecificFirstPart, monthlySpecificSecondPart, tempInterval)
                         End If
                     ElseIf _
                             intOutlookRepeatType = Microsoft.Office.Interop.Outlook.OlRecurrenceType.olRecursYearly Then
@@ -702,20 +699,20 @@ ErrHandler:
 
                         If recurrencePattern.NoEndDate Then
                             'Open ended
-                            m_yearRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime)
+                            yearlyRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime)
                         ElseIf recurrencePattern.Occurrences > 0 Then
                             'Has occurrences
                             tempOccurrences = recurrencePattern.Occurrences
-                            m_yearRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
+                            yearlyRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
                         Else
-                            m_yearRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
+                            yearlyRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
                         End If
 
                         dayOfMonth = recurrencePattern.DayOfMonth
                         Dim monthOfYear As Integer = recurrencePattern.MonthOfYear
                         ' The yearly-by-date branch passes only the day and month; Interval is not
                         ' read here, unlike the YearNth branch.
-                        recurrenceValues = m_yearRecurrenceSettings.GetValues(dayOfMonth, monthOfYear)
+                        recurrenceValues = yearlyRecurrenceSettings.GetValues(dayOfMonth, monthOfYear)
                     ElseIf _
                             intOutlookRepeatType = Microsoft.Office.Interop.Outlook.OlRecurrenceType.olRecursYearNth Then
 
@@ -723,13 +720,13 @@ ErrHandler:
 
                         If recurrencePattern.NoEndDate Then
                             'Open ended
-                            m_yearRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime)
+                            yearlyRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime)
                         ElseIf recurrencePattern.Occurrences > 0 Then
                             'Has occurrences
                             tempOccurrences = recurrencePattern.Occurrences
-                            m_yearRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
+                            yearlyRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime, tempOccurrences)
                         Else
-                            m_yearRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
+                            yearlyRecurrenceSettings = New YearlyRecurrenceSettings(tempStartDateWithTime, tempEndRepeatDate)
                         End If
 
                         iProgress = 115
@@ -769,14 +766,13 @@ ErrHandler:
                         End If
 
                         ' MonthOfYear (1 to 12) is cast directly to the third part.
-                        yearlySpecifcThirdPart = CType(recurrencePattern.MonthOfYear, _
+                        yearlySpecificThirdPart = CType(recurrencePattern.MonthOfYear, _
                                 YearlySpecificDatePartThree)
 
-                        tempBaseValue = 0
-                        m_yearRecurrenceSettings.AdjustmentValue = tempBaseValue
+                        yearlyRecurrenceSettings.AdjustmentValue = 0
                         recurrenceValues = _
-                                m_yearRecurrenceSettings.GetValues(yearlySpecificFirstPart, _
-                                        yearlySpecificSecondPart, yearlySpecifcThirdPart)
+                                yearlyRecurrenceSettings.GetValues(yearlySpecificFirstPart, _
+                                        yearlySpecificSecondPart, yearlySpecificThirdPart)
 
                     End If
         Else
@@ -789,7 +785,7 @@ ErrHandler:
 
             iProgress = 122
 
-            m_randomRecurrenceSettings = New RandomRecurrenceSettings(tempStartDateWithTime, _
+            randomRecurrenceSettings = New RandomRecurrenceSettings(tempStartDateWithTime, _
                     tempEndRepeatDate)
             ' This is an implicit Date to String conversion in the current culture's format. A
             ' single date holds no newline, so the split yields exactly one entry, the start. The
@@ -804,7 +800,7 @@ ErrHandler:
             WriteToLog("GetRecurrencePattern", "RandomDates (" & arrDates.GetLowerBound(0) & _
                     ", " & arrDates.GetUpperBound(0) & "): " & arrDates.GetValue(0))
 
-            recurrenceValues = m_randomRecurrenceSettings.GetValues(arrDates)
+            recurrenceValues = randomRecurrenceSettings.GetValues(arrDates)
         End If
 
         iProgress = 130
@@ -812,13 +808,13 @@ ErrHandler:
         GetRecurrencePattern = seriesInfo
 
         'Clean-up, since leaving
-        m_recurrenceSettings = Nothing
+        dailyRecurrenceSettings = Nothing
         dayOfWeekMask = New SelectedDayOfWeekValues
-        m_weekRecurrenceSettings = Nothing
-        m_monthRecurrenceSettings = Nothing
-        m_yearRecurrenceSettings = Nothing
-        m_randomRecurrenceSettings = Nothing
-        m_hourlyRecurrenceSettings = Nothing
+        weeklyRecurrenceSettings = Nothing
+        monthlyRecurrenceSettings = Nothing
+        yearlyRecurrenceSettings = Nothing
+        randomRecurrenceSettings = Nothing
+        hourlyRecurrenceSettings = Nothing
         recurrenceValues = Nothing
         tempStartDate = Nothing
         tempEndDate = Nothing
