@@ -111,8 +111,4 @@ Public MustInherit Class JobTest
         Return target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, arguments)
     End Function
 
-    Protected Shared Function PrivateField(ByVal target As Object, ByVal name As String) As Object
-        Return target.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(target)
-    End Function
-
 End Class
